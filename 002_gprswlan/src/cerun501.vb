@@ -19,7 +19,7 @@ Partial Module cerun501
     ''' <summary>
     ''' Integer pointer parameters take 0 as NULL.
     ''' </summary>
-    Public Declare Function CreateProcess Lib "Coredll.dll" Alias "CreateProcessW" (ByVal lpApplicationName As String, ByVal lpCommandLine As String, ByVal lpProcessAttributes As Integer, ByVal lpThreadAttributes As Integer, ByVal bInheritHandles As Integer, ByVal dwCreationFlags As Integer, ByVal lpEnvironment As Integer, ByVal lpCurrentDirectory As Integer, ByVal lpStartupInfo As Integer, ByVal lpProcessInformation As Integer) As Integer
+    Public Declare Function CreateProcess Lib "Coredll.dll" Alias "CreateProcessW" (<MarshalAs(UnmanagedType.LPWStr)> ByVal lpApplicationName As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal lpCommandLine As String, ByVal lpProcessAttributes As Integer, ByVal lpThreadAttributes As Integer, ByVal bInheritHandles As Integer, ByVal dwCreationFlags As Integer, ByVal lpEnvironment As Integer, ByVal lpCurrentDirectory As Integer, ByVal lpStartupInfo As Integer, ByVal lpProcessInformation As Integer) As Integer
 
     Public Const MOUSEEVENTF_MOVE = &H1
     Public Const MOUSEEVENTF_LEFTDOWN = &H2
@@ -52,7 +52,7 @@ Partial Module cerun501
     ''' <summary>
     ''' Matches class and title exactly and returns 0 when nothing matches.
     ''' </summary>
-    Declare Function FindWindow Lib "Coredll" Alias "FindWindowW" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+    Declare Function FindWindow Lib "Coredll" Alias "FindWindowW" (<MarshalAs(UnmanagedType.LPWStr)> ByVal lpClassName As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal lpWindowName As String) As Integer
 
     Declare Function GetWindow Lib "Coredll" Alias "GetWindow" (ByVal hwnd As Integer, ByVal wCmd As Integer) As Integer
     Public Const GW_CHILD = 5
