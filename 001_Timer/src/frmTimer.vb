@@ -8,7 +8,7 @@ Public Class frmTimer
     Inherits System.Windows.Forms.Form
 
 
-    Declare Function PlaySound Lib "coredll.dll" Alias "PlaySound" (ByVal pszSound As String, ByVal hMod As IntPtr, ByVal fdwSound As Integer) As Integer
+    Declare Function PlaySound Lib "coredll.dll" Alias "PlaySound" (<MarshalAs(UnmanagedType.LPStr)> ByVal pszSound As String, ByVal hMod As IntPtr, ByVal fdwSound As Integer) As Integer
     Declare Function SetForegroundWindow Lib "coredll.dll" (ByVal hWnd As Long) As Boolean
     Declare Function BringWindowToTop Lib "coredll.dll" (ByVal hWnd As Long) As Boolean
     Declare Function FindWindow Lib "coredll.dll" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
@@ -41,7 +41,7 @@ Public Class frmTimer
     ''' The default alarm sound sits next to the executable. The stored SoundFile replaces it on
     ''' load.
     ''' </summary>
-    Private msSoundFile As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) + "\AlarmClock.wav"
+    Private msSoundFile As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) + "\AlarmClock.wav"
     Private mbPlaySound As Boolean = True
     Private msPlayDuration As String = ""
     Private mbVibrate As Boolean = False
@@ -388,7 +388,7 @@ Public Class frmTimer
             ' Only the bare default file name is resolved against the application folder. Any
             ' other stored value is used as a full path.
             If msSoundFile.ToLower() = "alarmclock.wav" Then
-                msSoundFile = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) + "\" + msSoundFile
+                msSoundFile = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) + "\" + msSoundFile
             End If
 
             msPlayDuration = RegEdit.RegistryGetValue(hKey, "Duration")

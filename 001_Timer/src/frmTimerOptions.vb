@@ -31,7 +31,7 @@ Partial Public Class frmTimerOptions
         Me.ParentForm = ParentForm
     End Sub
 
-    Private Sub ChkSound_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ChkSound.CheckStateChanged
+    Private Sub ChkSound_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ChkSound.CheckStateChanged, ChkSound.CheckedChanged
         If ChkSound.Checked Then
             CboSound.Enabled = True
         Else
@@ -139,7 +139,7 @@ ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
             ' after it.
             FindFiles("\Application Data\Sounds\", Lists)
             FindFiles(System.IO.Path.GetDirectoryName( _
-                System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase), Lists)
+                System.Reflection.Assembly.GetExecutingAssembly().Location), Lists)
             FindFiles("\windows\", Lists)
             FindFiles("\Storage Card\My Documents\My Sounds\", Lists)
 
@@ -206,9 +206,9 @@ ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim sFile As String
 
         For Each sFile In System.IO.Directory.GetFiles(sPath, "*.wav")
-            ' The display name is the text after the last backslash, so "\windows\ring.wav" shows
-            ' as "ring.wav". The full path is the value.
-            alList.Add(New ComboItem(sFile.Substring(sFile.LastIndexOf("\") + 1), sFile))
+            ' The display name is the file name, so "\windows\ring.wav" shows as "ring.wav". The
+            ' full path is the value.
+            alList.Add(New ComboItem(IO.Path.GetFileName(sFile), sFile))
         Next
     End Sub
 
