@@ -169,7 +169,7 @@ Partial Module cerun501
     ''' </summary>
     Public Function apath()
         Dim lpx
-        lpx = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        lpx = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         ' letztes Zeichen \ ?
         If Mid(lpx, Len(lpx)) <> "\" Then
             apath = lpx & "\"
