@@ -322,16 +322,21 @@ int SendMessage(int handle, int msg, int wparam, int lparam)
     return 0;
 }
 
+/* Logs the call and tells whether the window is listed. */
+static int to_front(const char *call, int64_t handle)
+{
+    devlog("%s hwnd=%ld", call, (long)handle);
+    return find_window(handle, load_windows()) >= 0;
+}
+
 int SetForegroundWindow(int64_t handle)
 {
-    devlog("SetForegroundWindow hwnd=%ld", (long)handle);
-    return find_window(handle, load_windows()) >= 0;
+    return to_front("SetForegroundWindow", handle);
 }
 
 int BringWindowToTop(int64_t handle)
 {
-    devlog("BringWindowToTop hwnd=%ld", (long)handle);
-    return find_window(handle, load_windows()) >= 0;
+    return to_front("BringWindowToTop", handle);
 }
 
 int GetFocus(void)
