@@ -1,11 +1,13 @@
 # make test: builds both programs, the coredll stand-in and the tests, and runs all tests.
 # make timer / make gprswlan: starts a program with the stand-in. Without a display, both the
-# Timer and the tests get a 240x320 Xvfb screen like the device's.
+# Timer and the tests get a 240x320 Xvfb screen like the device's; the Timer also gets a window
+# manager on it that gives each form the whole screen, as the device's shell does.
 export LD_LIBRARY_PATH := $(CURDIR)/stubs/coredll
 export MONO_IOMAP := all
 export COREDLL_REGISTRY ?= $(CURDIR)/registry.reg
 NUNIT := mono $(or $(NUGET_PACKAGES),$(HOME)/.nuget/packages)/nunit.consolerunner/3.16.3/tools/nunit3-console.exe --noresult
-SCREEN := if [ -z "$$DISPLAY" ]; then Xvfb :99 -screen 0 240x320x24 & trap "kill $$!" EXIT; export DISPLAY=:99; sleep 2; fi
+SCREEN = if [ -z "$$DISPLAY" ]; then Xvfb :99 -screen 0 240x320x24 & X=$$!; trap "kill $$X" EXIT; export DISPLAY=:99; sleep 2; $(1) fi
+WM := matchbox-window-manager -use_titlebar no & trap "kill $$! $$X" EXIT; sleep 1;
 
 .PHONY: stub build test timer gprswlan
 
@@ -23,7 +25,7 @@ test: build
 timer: stub
 	dotnet build 001_Timer/src
 	grep -qs 'WeltaDor.Timer.Settings]' $(COREDLL_REGISTRY) || cat 001_Timer/src/Timer.reg >> $(COREDLL_REGISTRY)
-	$(SCREEN); mono 001_Timer/src/bin/Debug/net48/Timer.exe
+	$(call SCREEN,$(WM)); mono 001_Timer/src/bin/Debug/net48/Timer.exe
 
 gprswlan: stub
 	dotnet build 002_gprswlan/src
