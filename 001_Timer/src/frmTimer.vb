@@ -43,7 +43,7 @@ Public Class frmTimer
     ''' </summary>
     Private msSoundFile As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) + "\AlarmClock.wav"
     Private mbPlaySound As Boolean = True
-    Private msPlayDuration As String = ""
+    Private msPlayDuration As String = CStr(cPlayDuration)
     Private mbVibrate As Boolean = False
     ''' <summary>
     ''' Load and Closing share this key.

@@ -85,6 +85,21 @@ Public Class TimerTests
     End Sub
 
     <Test>
+    Public Sub FirstStartWithNoSettingsRingsTheDefaultAlarm()
+        IO.File.WriteAllText(RegFile, "REGEDIT4" & vbLf)
+        Environment.SetEnvironmentVariable("COREDLL_REGISTRY", RegFile)
+        NewLog()
+        OpenForm()
+        f.mnuStopWatch.PerformClick()
+        f.mnuTimer.PerformClick()
+        SetTimer("00", "00", "01")
+        f.mnuStartStop.PerformClick()
+        WaitForAlarm()
+        StringAssert.Contains("PlaySound " & AppDir & "\AlarmClock.wav flags=0x22019" & vbLf, Log())
+        Assert.AreEqual(5000, f.Timer1.Interval)
+    End Sub
+
+    <Test>
     Public Sub EntryChecksTheFields()
         Install()
         SetTimer("00", "ab", "05")
