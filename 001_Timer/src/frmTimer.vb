@@ -290,7 +290,7 @@ Public Class frmTimer
 
     Private Sub TxtMin_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtMin.TextChanged
         If Trim(TxtMin.Text) <> "" And IsNumeric(TxtMin.Text) = True Then
-            Dim x As Short = Convert.ToInt16(TxtMin.Text)
+            Dim x As Short = CShort(TxtMin.Text)
             ' Minutes and seconds must be 0 to 59 and hours 0 to 99. A value out of range is reset
             ' to "00" and Start is disabled.
             If x < 0 Or x > 59 Then
@@ -319,7 +319,7 @@ Public Class frmTimer
 
     Private Sub TxtSec_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSec.TextChanged
         If Trim(TxtSec.Text) <> "" And IsNumeric(TxtSec.Text) = True Then
-            Dim x As Short = Convert.ToInt16(TxtSec.Text)
+            Dim x As Short = CShort(TxtSec.Text)
             If x < 0 Or x > 59 Then
                 TxtSec.Text = "00"
                 TxtSec.SelectAll()
@@ -463,7 +463,7 @@ Public Class frmTimer
 
     Private Sub TxtHour_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtHour.TextChanged
         If Trim(TxtHour.Text) <> "" And IsNumeric(TxtHour.Text) = True Then
-            Dim x As Short = Convert.ToInt16(TxtHour.Text)
+            Dim x As Short = CShort(TxtHour.Text)
             If x < 0 Or x > 99 Then
                 TxtHour.Text = "00"
                 TxtHour.SelectAll()

@@ -115,6 +115,8 @@ Public Class TimerTests
         f.TxtMin.Text = "75"
         Assert.AreEqual("00", f.TxtMin.Text)
         Assert.IsFalse(f.mnuStartStop.Enabled)
+        f.TxtMin.Text = "5."
+        Assert.IsTrue(f.mnuStartStop.Enabled)
 
         f.TxtSec.Text = "7"
         f.TxtSec.Focus()
