@@ -339,9 +339,9 @@ Public Class frmTimer
 
             hKey = RegEdit.RegistryOpenKey(mRegSettingsPath)
             ' The timeout is saved as six characters, hhmmss. Load reads it back as fixed
-            ' two-character slices, so each field must hold exactly two digits, which the
-            ' LostFocus handlers provide.
-            res = RegEdit.RegistrySetValue(hKey, "Timeout", String.Format("{0:00}{1:00}{2:00}", TxtHour.Text, TxtMin.Text, TxtSec.Text))
+            ' two-character slices, so each field is formatted as two digits, as the LostFocus
+            ' handlers do.
+            res = RegEdit.RegistrySetValue(hKey, "Timeout", String.Format("{0:00}{1:00}{2:00}", Int(TxtHour.Text), Int(TxtMin.Text), Int(TxtSec.Text)))
         Catch ex As Exception
             'Run app if errors.
         End Try

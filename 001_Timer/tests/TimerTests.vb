@@ -208,7 +208,7 @@ Public Class TimerTests
     <Test>
     Public Sub ExitSavesTheTimeoutForTheNextStart()
         Install()
-        SetTimer("01", "02", "03")
+        SetTimer("1", "02", "3")
         f.mnuExit.PerformClick()
         Assert.AreEqual("010203", Reg("Timeout"))
         OpenForm()
