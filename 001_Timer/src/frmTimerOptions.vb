@@ -135,8 +135,7 @@ ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         CboSound.Items.Clear()
 
         Try
-            ' GetFiles throws on a missing folder, and the single Catch then skips every folder
-            ' after it.
+            ' FindFiles skips a missing folder, so the folders after it are still searched.
             FindFiles("\Application Data\Sounds\", Lists)
             FindFiles(System.IO.Path.GetDirectoryName( _
                 System.Reflection.Assembly.GetExecutingAssembly().Location), Lists)
@@ -205,6 +204,7 @@ ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
     Private Sub FindFiles(ByVal sPath As String, ByVal alList As ArrayList)
         Dim sFile As String
 
+        If Not System.IO.Directory.Exists(sPath) Then Exit Sub
         For Each sFile In System.IO.Directory.GetFiles(sPath, "*.wav")
             ' The display name is the file name, so "\windows\ring.wav" shows as "ring.wav". The
             ' full path is the value.

@@ -161,9 +161,10 @@ Public Class TimerTests
 
     <Test>
     Public Sub OptionsListTheSoundsAndSaveWhatTheNextAlarmUses()
-        ' "\Application Data\Sounds\" on the device, which MONO_IOMAP maps here.
-        IO.Directory.CreateDirectory("/Application Data/Sounds")
-        IO.File.Copy(IO.Path.Combine(AppDir, "AlarmClock.wav"), "/Application Data/Sounds/Chime.wav", True)
+        ' "\Storage Card\My Documents\My Sounds\" on the device, which MONO_IOMAP maps here; the
+        ' folders listed before it, but the application folder, are missing.
+        IO.Directory.CreateDirectory("/Storage Card/My Documents/My Sounds")
+        IO.File.Copy(IO.Path.Combine(AppDir, "AlarmClock.wav"), "/Storage Card/My Documents/My Sounds/Chime.wav", True)
         Install()
         Dim names As String() = Nothing, listEnabled = False
         OnDialog(Sub(dialog)
