@@ -195,6 +195,7 @@ ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Catch ex As Exception
 
         End Try
+        RegEdit.RegistryCloseKey(RegKHandle)
         mbInitializing = False
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
