@@ -182,6 +182,7 @@ Public Class frmTimer
             'Stopwatch
             lblTimer.Text = "00:00:00"
             Lblms.Text = "00"
+            iMSCounter = 0
         End If
     End Sub
 
