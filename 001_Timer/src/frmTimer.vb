@@ -8,7 +8,7 @@ Public Class frmTimer
     Inherits System.Windows.Forms.Form
 
 
-    Declare Function PlaySound Lib "coredll.dll" Alias "PlaySound" (<MarshalAs(UnmanagedType.LPStr)> ByVal pszSound As String, ByVal hMod As IntPtr, ByVal fdwSound As Integer) As Integer
+    Declare Function PlaySound Lib "coredll.dll" Alias "PlaySound" (<MarshalAs(UnmanagedType.LPWStr)> ByVal pszSound As String, ByVal hMod As IntPtr, ByVal fdwSound As Integer) As Integer
     Declare Function SetForegroundWindow Lib "coredll.dll" (ByVal hWnd As Long) As Boolean
     Declare Function BringWindowToTop Lib "coredll.dll" (ByVal hWnd As Long) As Boolean
     Declare Function FindWindow Lib "coredll.dll" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr

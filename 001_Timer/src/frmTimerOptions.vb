@@ -6,7 +6,7 @@ Partial Public Class frmTimerOptions
     Private mRegSettingsPath As String = "Software\WeltaDor\Timer\Settings"
     Private ParentForm As Form
 
-    Public Declare Ansi Function PlaySound Lib "coredll.dll" (ByVal pszSound As String, _
+    Public Declare Unicode Function PlaySound Lib "coredll.dll" (<MarshalAs(UnmanagedType.LPWStr)> ByVal pszSound As String, _
       ByVal hMod As IntPtr, _
       ByVal fdwSound As Integer) As Integer
     Const SND_SYNC As Integer = &H0

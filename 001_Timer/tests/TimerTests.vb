@@ -181,6 +181,7 @@ Public Class TimerTests
         CollectionAssert.IsSubsetOf({"Chime.wav", "AlarmClock.wav"}, names)
         Dim sound = Reg("SoundFile")
         StringAssert.EndsWith("Chime.wav", sound)
+        StringAssert.Contains("PlaySound " & sound & " flags=0x20001" & vbLf, Log())
         Assert.AreEqual({"True", "1", "False", "True"}, {Reg("SoundEnabled"), Reg("Duration"), Reg("Vibrate"), Reg("Startupwithstopwatch")})
 
         SetTimer("00", "00", "01")

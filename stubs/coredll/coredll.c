@@ -222,16 +222,16 @@ int RegSetValueEx(int handle, const char *name, int reserved, int type, const ch
 
 /* ---- sound and input ---- */
 
-int PlaySound(const char *sound, void *module, int flags)
+int PlaySound(const uint16_t *sound, void *module, int flags)
 {
-    char path[4096];
+    char s[4096], path[4096];
 
     if (!sound) {
         devlog("PlaySound stop");
         return 1;
     }
-    devlog("PlaySound %s flags=0x%X", sound, flags);
-    return access(unix_path(sound, path, sizeof path), F_OK) == 0;
+    devlog("PlaySound %s flags=0x%X", narrow(sound, s, sizeof s), flags);
+    return access(unix_path(s, path, sizeof path), F_OK) == 0;
 }
 
 int MessageBeep(int type)
