@@ -33,7 +33,7 @@ Public Class frmTimer
     Private dtTargetTime, dtStartTime As Date
     Private tsTimeLeft As TimeSpan
 
-    Private oEditModeHndler As New EditModeHandler()
+    Private oEditModeHandler As New EditModeHandler()
 
     Private iMSCounter As Short
 
@@ -279,7 +279,7 @@ Public Class frmTimer
     End Sub
 
     Private Sub TxtMin_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtMin.GotFocus
-        oEditModeHndler.SetNumberMode()
+        oEditModeHandler.SetNumberMode()
         TxtMin.SelectAll()
     End Sub
 
@@ -307,7 +307,7 @@ Public Class frmTimer
     End Sub
 
     Private Sub TxtSec_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSec.GotFocus
-        oEditModeHndler.SetNumberMode()
+        oEditModeHandler.SetNumberMode()
         TxtSec.SelectAll()
     End Sub
 
@@ -452,7 +452,7 @@ Public Class frmTimer
     End Sub
 
     Private Sub TxtHour_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtHour.GotFocus
-        oEditModeHndler.SetNumberMode()
+        oEditModeHandler.SetNumberMode()
         TxtHour.SelectAll()
     End Sub
 
@@ -477,7 +477,7 @@ Public Class frmTimer
         End If
     End Sub
 
-    Private Sub mnuOptions_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptions.Click
+    Private Sub mnuOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptions.Click
         Dim x As New frmTimerOptions(Me)
 
         Cursor.Current = Cursors.WaitCursor
