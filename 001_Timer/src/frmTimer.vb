@@ -144,7 +144,7 @@ Public Class frmTimer
             If iMSCounter >= 99 Then
                 iMSCounter = 0
             Else
-                iMSCounter = CShort(iMSCounter + 1)
+                iMSCounter += 1
             End If
             Lblms.Text = Format(iMSCounter, "00")
         End If
@@ -352,7 +352,7 @@ Public Class frmTimer
         Dim bStartWithStopwatch As Boolean
         Dim strTimeout As String = String.Empty
 
-        Dim y As Object
+        Dim y As Integer
         Dim x As Integer, uDisplay As Integer
 
         y = Screen.PrimaryScreen.WorkingArea.Height
@@ -361,7 +361,7 @@ Public Class frmTimer
         'Center labels horizontally
         lblTimer.Left = (x - lblTimer.Width) \ 2
         ' The hundredths label is right-aligned inside the timer label with a 25 px inset. It is
-        ' lowered 16 px (&H10) below the label's top.
+        ' lowered 16 px below the label's top.
         Lblms.Left = lblTimer.Left + lblTimer.Width - Lblms.Width - 25
         LblMsg.Left = (x - LblMsg.Width) \ 2
         Panel1.Left = (x - Panel1.Width) \ 2
@@ -372,7 +372,7 @@ Public Class frmTimer
         uDisplay = lblTimer.Height + LblMsg.Height + PicStopwatch.Height
 
         lblTimer.Top = (y - uDisplay) \ 2
-        Lblms.Top = lblTimer.Top + &H10
+        Lblms.Top = lblTimer.Top + 16
         LblMsg.Top = lblTimer.Top + lblTimer.Height
         Panel1.Top = LblMsg.Top + LblMsg.Height
         PicStopwatch.Top = Panel1.Top
