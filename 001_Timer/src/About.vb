@@ -45,13 +45,13 @@ Public Class About
         ParentForm.Hide()
 
         LblProduct.Top = 0
-        LblProduct.Width = CInt(width - 10)
+        LblProduct.Width = width - 10
         LblCompany.Top = LblProduct.Top + LblProduct.Height + 10
-        LblCompany.Width = CInt(width - 10)
+        LblCompany.Width = width - 10
         LblContact.Top = height - LblContact.Height
-        LblContact.Width = CInt(width - 10)
+        LblContact.Width = width - 10
         LblMsg.Top = LblContact.Top - LblMsg.Height
-        LblMsg.Width = CInt(width - 10)
+        LblMsg.Width = width - 10
 
         Dim asyName As System.Reflection.AssemblyName = System.Reflection.Assembly.GetExecutingAssembly().GetName()
         LblProduct.Text = asyName.Name & " " & asyName.Version.Major.ToString & "." & asyName.Version.Minor.ToString()
