@@ -73,19 +73,19 @@ Public Module RegEdit
     ''' True only when RegCloseKey returns 0.
     ''' </summary>
     Public Function RegistryCloseKey(ByVal iKey As Integer) As Boolean
-        Dim sRetVal As Boolean = False
+        Dim bRetVal As Boolean = False
 
         Try
             Dim lngRes As Integer = RegCloseKey(iKey)
 
             If lngRes = 0 Then
-                sRetVal = True
+                bRetVal = True
             End If
         Catch ex As Exception
             ' Handle error as per the needs.
         End Try
 
-        Return sRetVal
+        Return bRetVal
     End Function
 
     Public Function RegistryGetValue(ByVal iKey As Integer, ByVal sValueName As String) As String
@@ -116,7 +116,7 @@ Public Module RegEdit
     ''' True only when RegSetValueEx returns 0. The value is always stored as REG_SZ.
     ''' </summary>
     Public Function RegistrySetValue(ByVal iKey As Integer, ByVal sValueName As String, ByVal sValue As String) As Boolean
-        Dim sRetVal As Boolean = False
+        Dim bRetVal As Boolean = False
 
         Try
             Dim strData() As Byte
@@ -126,13 +126,13 @@ Public Module RegEdit
             Dim lngRes As Integer = RegSetValueEx(iKey, sValueName, 0, REG_SZ, sValue, strData.Length)
 
             If lngRes = 0 Then
-                sRetVal = True
+                bRetVal = True
             End If
         Catch ex As Exception
             ' Handle error as per the needs.
         End Try
 
-        Return sRetVal
+        Return bRetVal
     End Function
 
 End Module
